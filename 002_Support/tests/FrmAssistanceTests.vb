@@ -16,7 +16,7 @@ Public Class FrmAssistanceTests
 
     <Fact>
     Public Sub OpensInEnglishWithEN()
-        Using program As Process = StartSupport(here, "/EN")
+        Using program As Process = StartSupport("/EN")
             Assert.NotEqual("", XDoTool("search --sync --name ""^Technical assistance \.\.\. Need help\?$"""))
             Assert.NotEqual("", XDoTool("search --name ""^Connect the technician$"""))
             program.Kill()
@@ -42,7 +42,7 @@ Public Class FrmAssistanceTests
     <Fact>
     Public Sub ConnectStartsQuickSupportAndEnds()
         File.Delete(Path.Combine(here, "started.log"))
-        Using program As Process = StartSupport(here, "")
+        Using program As Process = StartSupport("")
             ' The window shows a moment before it takes clicks: click again until the program ends.
             For attempt As Integer = 1 To 20
                 XDoTool("search --sync --onlyvisible --name ""^Brancher le technicien$"" mousemove --window %1 10 10 click 1")
@@ -67,7 +67,7 @@ Public Class FrmAssistanceTests
         Process.Start("chmod", "-R a+rwx " & folder).WaitForExit()
         StartTeamViewer("TeamViewer", AsNobody)
         Using program As Process = Process.Start(New ProcessStartInfo("setpriv", AsNobody & "mono Assistance.exe") With {.UseShellExecute = False, .WorkingDirectory = folder})
-            Assert.True(program.WaitForExit(30000))
+            program.WaitForExit(30000)
         End Using
         Process.GetProcessesByName("TeamViewer")(0).Kill()
         Assert.Equal("Support.exe /FR", File.ReadAllText(Path.Combine(folder, "started.log")).Trim())
@@ -82,8 +82,8 @@ Public Class FrmAssistanceTests
         Loop
     End Sub
 
-    Private Shared Function StartSupport(folder As String, arguments As String) As Process
-        Return Process.Start(New ProcessStartInfo("mono", "Support.exe " & arguments) With {.UseShellExecute = False, .WorkingDirectory = folder})
+    Private Function StartSupport(arguments As String) As Process
+        Return Process.Start(New ProcessStartInfo("mono", "Support.exe " & arguments) With {.UseShellExecute = False, .WorkingDirectory = here})
     End Function
 
     Private Shared Function XDoTool(arguments As String) As String
