@@ -101,18 +101,26 @@ Public Class FrmAssistance
 
         For Each proc As Process In TW_Process
             txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture de : ", "Closing : ") & proc.ProcessName.ToString() & "... ")
-            proc.Kill()
-            ' WaitForExit has no timeout, so the UI thread blocks until each process ends.
-            proc.WaitForExit()
-            txtLog.AppendText(IIf(xLanguage = "FR", "Succès.", "Success.") & vbCrLf)
+            Try
+                proc.Kill()
+                ' WaitForExit has no timeout, so the UI thread blocks until each process ends.
+                proc.WaitForExit()
+                txtLog.AppendText(IIf(xLanguage = "FR", "Succès.", "Success.") & vbCrLf)
+            Catch
+                txtLog.AppendText(IIf(xLanguage = "FR", "Échec.", "Fail.") & vbCrLf)
+            End Try
         Next proc
 
         TWServices_Process = Process.GetProcessesByName("TeamViewer_Service")
         For Each sproc As Process In TWServices_Process
             txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture de : ", "Closing : ") & sproc.ProcessName.ToString() & "... ")
-            sproc.Kill()
-            sproc.WaitForExit()
-            txtLog.AppendText(IIf(xLanguage = "FR", "Succès.", "Success.") & vbCrLf)
+            Try
+                sproc.Kill()
+                sproc.WaitForExit()
+                txtLog.AppendText(IIf(xLanguage = "FR", "Succès.", "Success.") & vbCrLf)
+            Catch
+                txtLog.AppendText(IIf(xLanguage = "FR", "Échec.", "Fail.") & vbCrLf)
+            End Try
         Next sproc
 
     End Sub
@@ -142,6 +150,8 @@ Public Class FrmAssistance
             ' Reading Status throws when the service is not installed, and that case is reported
             ' as no active service.
             txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture du service ... Aucun service en fonction.", "Closing service ... No active service.") & vbCrLf)
+        Finally
+            sv.Dispose()
         End Try
 
     End Sub
@@ -174,8 +184,8 @@ Public Class FrmAssistance
             Try
                 processStarted = Process.Start(startInfo)   'démarre le processus avec les paramètres spécifiés
                 End
-            Catch
-
+            Catch ex As Exception
+                txtLog.AppendText(ex.Message & vbCrLf)
             End Try
         Else
             If xLanguage = "FR" Then

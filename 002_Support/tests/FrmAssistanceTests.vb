@@ -57,23 +57,49 @@ Public Class FrmAssistanceTests
     ' the recording stand-in, and the program itself is copied as Assistance.exe.
     <Fact>
     Public Sub RelaunchesWithElevationWhenNotAdministrator()
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
-        Directory.CreateDirectory(folder)
-        For Each dll As String In Directory.GetFiles(here, "*.dll")
-            File.Copy(dll, Path.Combine(folder, Path.GetFileName(dll)))
-        Next
-        File.Copy(Path.Combine(here, "Support.exe"), Path.Combine(folder, "Assistance.exe"))
+        Dim folder As String = CopyAsAssistance()
         File.Copy(Path.Combine(here, "TeamViewerQS_en-idcxxxxxxxx.exe"), Path.Combine(folder, "Support.exe"))
-        Process.Start("chmod", "-R a+rwx " & folder).WaitForExit()
         StartTeamViewer("TeamViewer", AsNobody)
-        Using program As Process = Process.Start(New ProcessStartInfo("setpriv", AsNobody & "mono Assistance.exe") With {.UseShellExecute = False, .WorkingDirectory = folder})
+        Using program As Process = StartAssistance(folder, AsNobody)
             program.WaitForExit(30000)
         End Using
         Process.GetProcessesByName("TeamViewer")(0).Kill()
         Assert.Equal("Support.exe /FR", File.ReadAllText(Path.Combine(folder, "started.log")).Trim())
     End Sub
 
+    ' The relaunch fails (no Support.exe beside it), so the window goes on as nobody and tries to close
+    ' root's TeamViewer, which it can see (CAP_SYS_PTRACE) but not kill: it reports the failure and stays.
+    <Fact>
+    Public Sub StaysOpenWhenTeamViewerCannotBeClosed()
+        Dim folder As String = CopyAsAssistance()
+        StartTeamViewer("TeamViewer", "")
+        Using program As Process = StartAssistance(folder, AsNobody & "--inh-caps +sys_ptrace --ambient-caps +sys_ptrace ")
+            Do Until program.HasExited OrElse XDoTool("search --onlyvisible --name ""^Fermer TeamViewer$""") <> ""
+                Threading.Thread.Sleep(200)
+            Loop
+            Assert.False(program.HasExited)
+            program.Kill()
+        End Using
+        Process.GetProcessesByName("TeamViewer")(0).Kill()
+    End Sub
+
     Const AsNobody As String = "--reuid=nobody --regid=nogroup --clear-groups "
+
+    ' A folder that everyone may use, holding the program copied as Assistance.exe.
+    Private Function CopyAsAssistance() As String
+        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Directory.CreateDirectory(folder)
+        For Each dll As String In Directory.GetFiles(here, "*.dll")
+            File.Copy(dll, Path.Combine(folder, Path.GetFileName(dll)))
+        Next
+        File.Copy(Path.Combine(here, "Support.exe"), Path.Combine(folder, "Assistance.exe"))
+        Process.Start("chmod", "-R a+rwx " & folder).WaitForExit()
+        Return folder
+    End Function
+
+    Private Function StartAssistance(folder As String, asUser As String) As Process
+        Return Process.Start(New ProcessStartInfo("setpriv", asUser & "mono Assistance.exe") With {.UseShellExecute = False, .WorkingDirectory = folder})
+    End Function
 
     Private Sub StartTeamViewer(name As String, asUser As String)
         Process.Start(New ProcessStartInfo("setpriv", asUser & "sh " & Path.Combine(here, "teamviewer-process.sh") & " " & name) With {.UseShellExecute = False})
