@@ -76,19 +76,19 @@ Public Class FrmAssistance
     ''' only when something was found.
     ''' </summary>
     Public Function CheckProcess() As Long
-        Dim TWCustomid As Long = 0
+        Dim TWProcessCount As Long = 0
         Dim TW_Process() As Process = Process.GetProcessesByName("TeamViewer")
-        TWCustomid += TW_Process.Count()
+        TWProcessCount += TW_Process.Count()
 
         Dim TWServices_Process() As Process = Process.GetProcessesByName("TeamViewer_Service")
-        TWCustomid += TWServices_Process.Count()
+        TWProcessCount += TWServices_Process.Count()
 
-        If (TWCustomid = 0) Then
+        If (TWProcessCount = 0) Then
             Button1.Visible = False
         Else
             Button1.Visible = True
         End If
-        Return TWCustomid 'retourne une valeur si le processus est trouvé, 0 si non trouvé.
+        Return TWProcessCount 'retourne une valeur si le processus est trouvé, 0 si non trouvé.
     End Function
 
     Public Sub KillProcess()
