@@ -45,7 +45,6 @@ Public Class FrmAssistance
     Private Sub ReloadWithElevation()
 
         Dim startInfo As New ProcessStartInfo()   'va contenir ce qui sera éxécuté par Process
-        Dim processStarted As New Process()       'processus d'éxécution
 
         'Préparation de la structure contenant ce qui sera envoyé au Process
         With startInfo
@@ -63,7 +62,7 @@ Public Class FrmAssistance
         ' elevation prompt is refused, the exception is swallowed and the form keeps running
         ' without elevation.
         Try
-            processStarted = Process.Start(startInfo)   'démarre le processus avec les paramètres spécifiés           
+            Process.Start(startInfo)   'démarre le processus avec les paramètres spécifiés           
             End
         Catch
             'Si jamais le fichier .exe est introuvable, pas besoin de lancer une sous-echappe très grave.
@@ -100,7 +99,7 @@ Public Class FrmAssistance
         Dim TWServices_Process() As Process
 
         For Each proc As Process In TW_Process
-            txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture de : ", "Closing : ") & proc.ProcessName.ToString() & "... ")
+            txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture de : ", "Closing : ") & proc.ProcessName & "... ")
             Try
                 proc.Kill()
                 ' WaitForExit has no timeout, so the UI thread blocks until each process ends.
@@ -113,7 +112,7 @@ Public Class FrmAssistance
 
         TWServices_Process = Process.GetProcessesByName("TeamViewer_Service")
         For Each sproc As Process In TWServices_Process
-            txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture de : ", "Closing : ") & sproc.ProcessName.ToString() & "... ")
+            txtLog.AppendText(IIf(xLanguage = "FR", "Fermeture de : ", "Closing : ") & sproc.ProcessName & "... ")
             Try
                 sproc.Kill()
                 sproc.WaitForExit()
@@ -171,7 +170,6 @@ Public Class FrmAssistance
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim startInfo As New ProcessStartInfo()   'va contenir ce qui sera éxécuté par Process
-        Dim processStarted As New Process()       'processus d'éxécution
 
         If Not IsTWLoad Then
             With startInfo
@@ -182,7 +180,7 @@ Public Class FrmAssistance
             End With
 
             Try
-                processStarted = Process.Start(startInfo)   'démarre le processus avec les paramètres spécifiés
+                Process.Start(startInfo)   'démarre le processus avec les paramètres spécifiés
                 End
             Catch ex As Exception
                 txtLog.AppendText(ex.Message & vbCrLf)
