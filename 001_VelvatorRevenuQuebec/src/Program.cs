@@ -306,7 +306,6 @@ namespace Velvator.RevenuQuebec
             // uploaded bytes.
             using (StreamReader sr = new StreamReader(filename, Encoding.GetEncoding("ISO-8859-1"), true))
             {
-                byte[] content = null;
                 using (MemoryStream ms = new MemoryStream())
                 {
                     byte[] buffer = new byte[512];
@@ -315,9 +314,8 @@ namespace Velvator.RevenuQuebec
                     {
                         ms.Write(buffer, 0, count);
                     }
-                    content = ms.ToArray();
+                    return ms.ToArray();
                 }
-                return content;
             }
         }
 
