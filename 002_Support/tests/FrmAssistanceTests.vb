@@ -1,6 +1,6 @@
-' Opens FrmAssistance in this process where the job stays in it, and runs Support.exe as its own
-' process (under the display that the test command gives) where the job reads the command line or
-' ends the program. The stand-ins come from stubs/.
+' Opens FrmAssistance in this process where what is tested stays in the form, and runs Support.exe
+' as its own process (under the display that the test command gives) where it reads the command line
+' or ends the program. The stand-ins come from stubs/.
 Public Class FrmAssistanceTests
 
     ReadOnly here As String = AppDomain.CurrentDomain.BaseDirectory
